@@ -496,12 +496,12 @@ L0:
                 ' gives 12.5, and samples every 6.25. The rounded pitch is written back to Cbo_TPB
                 ' so later steps use the same value. An empty LUPREC or division field fails the
                 ' conversion and lands in L0.
-                SKIP = System.Math.Round(SKIP, LUPREC, MidpointRounding.AwayFromZero)
+                SKIP = System.Math.Round(SKIP, CInt(LUPREC), MidpointRounding.AwayFromZero)
                 Form_main.Cbo_TPB.Text = CStr(SKIP)
                 SKIP = SKIP / 2
             Else
                 SKIP = Val(CStr(Ans_TPL)) / Form_main.Cbo_bunkatu.Text
-                SKIP = System.Math.Round(SKIP, LUPREC, MidpointRounding.AwayFromZero)
+                SKIP = System.Math.Round(SKIP, CInt(LUPREC), MidpointRounding.AwayFromZero)
                 Form_main.Cbo_TPB.Text = CStr(SKIP)
                 SKIP = SKIP / 2
             End If
