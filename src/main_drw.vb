@@ -2187,7 +2187,7 @@ L0:
                 LX_2 = Lst_LWXxi(I)
                 LY_2 = Lst_LWYyi(I)
                 ' The next sample's points feed the arc. The last sample has none, so these keep
-                ' the previous values.
+                ' the previous values and it gets no arc.
                 If I < Lst_TPXxi.Count - 1 Then
                     LYn_x = Lst_TPXxi(I + 1)
                     LYn_y = Lst_TPYyi(I + 1)
@@ -2345,36 +2345,38 @@ L0:
                     .Add(CStr(c_cs))
                     ' ARC entity: 10/20/30 is the centre, 40 the radius, and 50/51 the start and
                     ' end angles in degrees.
-                    .Add("0")
-                    .Add("ARC")
-                    .Add("5")
-                    .Add(c_handel2)
-                    .Add("100")
-                    .Add("AcDbEntity")
-                    .Add("8")           'LAYER
-                    .Add(CLAYER)
-                    .Add("6")
-                    .Add(CELTYPE)
-                    .Add("62")
-                    .Add(CECOLOR)
-                    .Add("370")
-                    .Add(CELWEIGHT)
-                    .Add("100")
-                    .Add("AcDbCircle")
-                    .Add("10")      'X1
-                    .Add(CStr(LX_8))
-                    .Add("20")      'Y1
-                    .Add(CStr(LY_8))
-                    .Add("30")      'Z1
-                    .Add(CStr(Hangen))
-                    .Add("40")
-                    .Add(CStr(ARC_R))
-                    .Add("100")
-                    .Add("AcDbArc")
-                    .Add("50")
-                    .Add(CStr(LY_9))
-                    .Add("51")
-                    .Add(CStr(LY_10))
+                    If I < Lst_TPXxi.Count - 1 Then
+                        .Add("0")
+                        .Add("ARC")
+                        .Add("5")
+                        .Add(c_handel2)
+                        .Add("100")
+                        .Add("AcDbEntity")
+                        .Add("8")           'LAYER
+                        .Add(CLAYER)
+                        .Add("6")
+                        .Add(CELTYPE)
+                        .Add("62")
+                        .Add(CECOLOR)
+                        .Add("370")
+                        .Add(CELWEIGHT)
+                        .Add("100")
+                        .Add("AcDbCircle")
+                        .Add("10")      'X1
+                        .Add(CStr(LX_8))
+                        .Add("20")      'Y1
+                        .Add(CStr(LY_8))
+                        .Add("30")      'Z1
+                        .Add(CStr(Hangen))
+                        .Add("40")
+                        .Add(CStr(ARC_R))
+                        .Add("100")
+                        .Add("AcDbArc")
+                        .Add("50")
+                        .Add(CStr(LY_9))
+                        .Add("51")
+                        .Add(CStr(LY_10))
+                    End If
                 End With
             End If
         Next I
