@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Drives AutoCAD's command line around the drawing: the block-name check before the finished DXF
 ''' is brought in, bringing it in, and the distance the form's measure buttons ask for.

@@ -1,5 +1,3 @@
-Imports System.Text
-
 ''' <summary>
 ''' Reads AutoCAD's text window: the command line as it shows now and the history above it.
 ''' com_Acad picks one of the four captions into TextWindname and its length into TextWindLen.
@@ -32,10 +30,10 @@ Module GetAuto
     Private Delegate Function EnumWindowsProc(ByVal hWnd As IntPtr, ByVal lParam As IntPtr) As Boolean
     Private Declare Auto Function EnumWindows Lib "user32" (ByVal lpEnumFunc As EnumWindowsProc, ByVal lParam As IntPtr) As Boolean
     Private Declare Auto Function EnumChildWindows Lib "user32" (ByVal hWndParent As IntPtr, ByVal lpEnumFunc As EnumWindowsProc, ByVal lParam As IntPtr) As Boolean
-    Private Declare Auto Function GetWindowText Lib "user32" (ByVal hWnd As IntPtr, ByVal lpString As StringBuilder, ByVal nMaxCount As Integer) As Integer
-    Private Declare Auto Function GetClassName Lib "user32" (ByVal hWnd As IntPtr, ByVal lpClassName As StringBuilder, ByVal nMaxCount As Integer) As Integer
+    Private Declare Auto Function GetWindowText Lib "user32" (ByVal hWnd As IntPtr, ByVal lpString As Text.StringBuilder, ByVal nMaxCount As Integer) As Integer
+    Private Declare Auto Function GetClassName Lib "user32" (ByVal hWnd As IntPtr, ByVal lpClassName As Text.StringBuilder, ByVal nMaxCount As Integer) As Integer
     Private Declare Auto Function SendMessageLen Lib "user32" Alias "SendMessage" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
-    Private Declare Auto Function SendMessageText Lib "user32" Alias "SendMessage" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As IntPtr, ByVal lParam As StringBuilder) As IntPtr
+    Private Declare Auto Function SendMessageText Lib "user32" Alias "SendMessage" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As IntPtr, ByVal lParam As Text.StringBuilder) As IntPtr
 
     ''' <summary>コマンドラインの取得</summary>
     Public Sub GetCommand()
@@ -63,7 +61,7 @@ Module GetAuto
         Dim hText As IntPtr = IntPtr.Zero
         Dim strCaption As String = ""
         EnumWindows(Function(hWnd As IntPtr, lParam As IntPtr) As Boolean
-                        Dim sb As New StringBuilder(512)
+                        Dim sb As New Text.StringBuilder(512)
                         GetWindowText(hWnd, sb, sb.Capacity)
                         If Strings.Left(sb.ToString(), CInt(TextWindLen)) = TextWindname Then
                             hText = hWnd
@@ -80,7 +78,7 @@ Module GetAuto
 
         Dim hEdit As IntPtr = IntPtr.Zero
         EnumChildWindows(hText, Function(hWnd As IntPtr, lParam As IntPtr) As Boolean
-                                    Dim sb As New StringBuilder(256)
+                                    Dim sb As New Text.StringBuilder(256)
                                     GetClassName(hWnd, sb, sb.Capacity)
                                     If sb.ToString().IndexOf("Edit", StringComparison.OrdinalIgnoreCase) >= 0 Then
                                         hEdit = hWnd
@@ -91,7 +89,7 @@ Module GetAuto
         If hEdit = IntPtr.Zero Then Return Nothing
 
         Dim intLen As Integer = SendMessageLen(hEdit, WM_GETTEXTLENGTH, IntPtr.Zero, IntPtr.Zero).ToInt32()
-        Dim sbText As New StringBuilder(intLen + 1)
+        Dim sbText As New Text.StringBuilder(intLen + 1)
         SendMessageText(hEdit, WM_GETTEXT, New IntPtr(sbText.Capacity), sbText)
         Return sbText.ToString()
     End Function

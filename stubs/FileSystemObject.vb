@@ -1,8 +1,6 @@
 ' Stand-in for Windows' Scripting.FileSystemObject (scrrun.dll). There is no COM under Mono, so
 ' CreateObject("Scripting.FileSystemObject") finds this class by its ProgId. It holds only the
 ' members the program calls, and does the real file work with System.IO.
-Imports System.IO
-Imports System.Runtime.InteropServices
 
 <ProgId("Scripting.FileSystemObject")>
 Public Class FileSystemObject

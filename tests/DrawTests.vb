@@ -1,5 +1,3 @@
-Imports slope_velnenix
-
 ''' <summary>
 ''' 作図's calculation from the two polylines' DXF to the DXF that goes back to AutoCAD. top.dxf
 ''' is a straight top edge at y = 5000 from x = 0 to 10000; low.dxf the lower edge (see LowY). The

@@ -1,6 +1,3 @@
-Imports System.IO
-Imports slope_velnenix
-
 ''' <summary>
 ''' Runs 作図's steps in Obj_Draw's order on two DXF files laid out as AutoCAD's DXFOUT writes one
 ''' selected polyline, the way Pline_DXFout leaves each pick in temp.dxf, and reads back the DXF

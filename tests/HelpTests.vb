@@ -1,5 +1,3 @@
-Imports slope_velnenix
-
 Public Class HelpTests
     <Fact>
     Public Sub HelpFile_StandsBesideTheProgram()

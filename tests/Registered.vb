@@ -1,5 +1,3 @@
-Imports slope_velnenix
-
 ''' <summary>
 ''' Tests behind the registration check: each registers with the program's own regSetM, opens the
 ''' main window afresh, and afterwards removes the stored registration and the slope.ini that the

@@ -1,5 +1,3 @@
-Imports slope_velnenix
-
 ''' <summary>
 ''' The trial lock: a fresh start is locked until Dialog1 takes the right password.
 ''' </summary>

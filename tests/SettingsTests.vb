@@ -1,5 +1,3 @@
-Imports slope_velnenix
-
 ''' <summary>
 ''' slope.ini written at 終了 and read at the next start, and the *.velnenix files of 保存 and 読込.
 ''' </summary>

@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports slope_velnenix
-
 ''' <summary>
 ''' The start and the option rules of the main window.
 ''' </summary>

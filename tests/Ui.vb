@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports slope_velnenix
-
 ''' <summary>
 ''' Drives the program's own windows from the tests: the main window as the application opens it,
 ''' and the modal boxes that a user answers.
