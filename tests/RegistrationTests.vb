@@ -12,6 +12,8 @@ Public Class RegistrationTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Forms.Dialog1 = Nothing
+        Forms.AboutBox1 = Nothing
         Registered.Unregister()
     End Sub
 
