@@ -4,10 +4,10 @@
 ''' </summary>
 Module GetAuto
     ' テキストウィンドウのタイトル（R16以降, R15以前, LT R16以降, LT R15以前）
-    Public TextCaption As String = "AutoCAD テキスト ウィンドウ - "
-    Public TextCaptionOL As String = "AutoCAD ﾃｷｽﾄ ｳｨﾝﾄﾞｳ - "
-    Public TextLTCaption As String = "AutoCAD LT テキスト ウィンドウ - "
-    Public TextLTCaptionOL As String = "AutoCAD LT ﾃｷｽﾄ ｳｨﾝﾄﾞｳ - "
+    Public Const TextCaption As String = "AutoCAD テキスト ウィンドウ - "
+    Public Const TextCaptionOL As String = "AutoCAD ﾃｷｽﾄ ｳｨﾝﾄﾞｳ - "
+    Public Const TextLTCaption As String = "AutoCAD LT テキスト ウィンドウ - "
+    Public Const TextLTCaptionOL As String = "AutoCAD LT ﾃｷｽﾄ ｳｨﾝﾄﾞｳ - "
     Public TextWindname As String = ""
     Public TextWindLen As String = "0"
 
