@@ -78,6 +78,7 @@ Friend Class Class_coord
                     arc_line_p = Yx
                     Exit Function
                 Case Else
+                    arc_line_p = 0 : ClasErr2 = "引数エラー"
                     Exit Function
             End Select
         Else
@@ -190,8 +191,8 @@ Friend Class Class_coord
         A = R0 * R0
         R1 = R1 * R1 - (A - X0 * X0) * B * 4
         ' This solves a quadratic for the X of a centre at distance R0 from both points. A
-        ' negative discriminant means no such circle exists. The sign of F0 chooses the root and
-        ' the side for Yp.
+        ' negative discriminant means no such circle exists. The sign of F0 chooses the root, and
+        ' Yp is then read off the chord's perpendicular bisector.
         S = N * N - C * R1
         If S < 0 Then
             arc_p = 0 : ClasErr1 = "値が適当でありません" : Exit Function
@@ -207,7 +208,12 @@ Friend Class Class_coord
             If Dx < 0 Then
                 arc_p = 0 : ClasErr1 = "値が適当でありません" : Exit Function
             Else
-                Yp = Y0 + S * Math.Sqrt(Dx)
+                ' A level chord (Dy 0) leaves only the side of the centre, which F0 chooses.
+                If Dy <> 0 Then
+                    Yp = (Y0 + Y1) / 2 - (X1 - X0) * (Xp - (X0 + X1) / 2) / Dy
+                Else
+                    Yp = Y0 + S * Math.Sqrt(Dx)
+                End If
                 ' This is the distance from the centre to the chord midpoint. The angle at the
                 ' centre is then 2·atan(half chord / distance), or π when the chord is a diameter.
                 S = Math.Sqrt(A - C * 0.25)
@@ -498,7 +504,7 @@ ExLine:
         L = Math.Sqrt(X ^ 2 + Y ^ 2)
         D0 = Math.Abs(D) * L / 2
         R = L ^ 2 / (8 * D0) + D0 / 2
-        If L > R * 2 Or R < 0 Then
+        If L > R * 2 Or R < 0 Or D = 0 Then
             Arc_Mxy = 0 : ClasErr1 = "データに誤りがあります"
             Exit Function
         Else
