@@ -139,7 +139,6 @@ Module acad_Tool
         ' メモリ上にコピー（ポインタ取得）
         Dim handle As GCHandle = GCHandle.Alloc(byteData, GCHandleType.Pinned)
         Dim ptr As IntPtr = handle.AddrOfPinnedObject()
-        handle.Free()
 
         ' 構造体に設定
         CDS.lpdata = ptr.ToInt64()               ' ポインタ（IntPtr → Int64）
@@ -149,6 +148,8 @@ Module acad_Tool
         ' メッセージ送信
         Dim intReturn As Integer
         intReturn = CInt(SendMessage_7(hWnd, WM_COPYDATA, &H1&, CDS))
+        ' The buffer stays pinned until SendMessage has returned.
+        handle.Free()
         PostMessage(hWnd, WM_NULL, 0, 0)
     End Sub
 
@@ -179,7 +180,6 @@ Module acad_Tool
 
         Dim handle As GCHandle = GCHandle.Alloc(byteData, GCHandleType.Pinned)
         Dim ptr As IntPtr = handle.AddrOfPinnedObject()
-        handle.Free()
 
         ' 構造体にセット
         CDS.lpdata = ptr.ToInt64()
@@ -189,6 +189,8 @@ Module acad_Tool
         ' メッセージ送信
         Dim intReturn As Integer
         intReturn = CInt(SendMessage_7(hWnd, WM_COPYDATA, &H1&, CDS))
+        ' The buffer stays pinned until SendMessage has returned.
+        handle.Free()
         PostMessage(hWnd, WM_NULL, 0, 0)
     End Sub
 
@@ -474,13 +476,13 @@ endLoop:
             Do While sr.Peek() > -1
                 LineCount = LineCount + 1
                 StrLine = sr.ReadLine
-                ' Lines are compared whole, so a later line equal to Section or TABLE moves the
-                ' start point.
+                ' Lines are compared whole, so a later line equal to Section moves the start
+                ' point. TABLE keeps its first line, where the collection and its numbering start.
                 Select Case StrLine
                     Case Is = Section
                         SectionFirst = LineCount
                     Case Is = TABLE
-                        TableFirst = LineCount
+                        If TableFirst = 0 Then TableFirst = LineCount
                 End Select
                 If TABLE = "" Then
                     If SectionFirst > 0 Then
@@ -537,7 +539,7 @@ endLoop:
                     ' equals Symbo.
                     If FindMode = 1 And CodeMode = 2 Then
                         LineStr = LineStr & vbCr & ItemData
-                        DataList = DataList & (SectionFirst + LineCount - 1) & "/" & ItemData & vbTab
+                        DataList = DataList & (If(TABLE = "", SectionFirst, TableFirst) + LineCount - 1) & "/" & ItemData & vbTab
                     End If
                     If LineNo = 1 And ItemData = Symbo Then
                         CodeMode = 2
