@@ -506,6 +506,8 @@ L0:
                 SKIP = SKIP / 2
             End If
         End If
+        ' An empty or zero pitch never moves the samples along, so it ends in L0 too.
+        If SKIP <= 0 Then GoTo L0
         siteirep = 0
         ' Probe ray length: half the pitch, but at least 1. Only the ray's direction matters to
         ' the crossing tests, and a minimum keeps it from collapsing when the pitch is small.
@@ -558,7 +560,7 @@ L0:
                         ' length at this segment's start. Spacing therefore continues over
                         ' vertices. Example: with SKIP 2.5 and a first segment 6 long, samples
                         ' fall at 0, 2.5 and 5. The next one, at 7.5, lands 1.5 into the second
-                        ' segment. SKIP must be positive, because with 0 the sample position never
+                        ' segment. SKIP is positive here, because with 0 the sample position never
                         ' passes the segment end and the loop does not finish.
                         Do While Lw_tmp >= SKIP * siteirep
                             TPXn = coord.arc_p2(LX_1, LY_1, LX_2, LY_2, M_tmp, KD, (SKIP * siteirep - TPTs) * l, Bow, 1)
@@ -710,6 +712,9 @@ L0:
                         hitFlg = True
                         Exit Do
                     End If
+                    ' Without a pitch the next probe would be this one again, so no crossing is
+                    ' found.
+                    If SKIP <= 0 Then GoTo L1
 
                     N = N + 1
                 Loop
@@ -743,6 +748,7 @@ L0:
                         hitFlg = True
                         Exit Do
                     End If
+                    If SKIP <= 0 Then GoTo L1
 
                     N = N + 1
                 Loop
@@ -1247,7 +1253,7 @@ L0:
         Next j
 
         For j = 1 To i
-            pChar = pChar & intWork(CInt(Rnd() * 16))
+            pChar = pChar & intWork(CInt(Int(Rnd() * 16)))
         Next j
 
     End Sub
@@ -2287,8 +2293,9 @@ L0:
                     End If
                     ' Radius from chord c and height h. With a = atan(h/(c/2)), R = c/(2·sin 2a),
                     ' which equals ((c/2)²+h²)/(2h). Example: c 4 and h 1 give R 2.5. At the cap,
-                    ' a is 45° and R is c/2. A height of 0 makes sin 2a zero and the radius
-                    ' unbounded.
+                    ' a is 45° and R is c/2. A height of 0 would make sin 2a zero and the radius
+                    ' unbounded, so it ends in L0.
+                    If TKK <= 0 Then GoTo L0
                     TKKa = System.Math.Atan(TKK / (TKKb / 2))
                     ARC_R = TKKb / (2 * (System.Math.Sin(TKKa * 2)))
 

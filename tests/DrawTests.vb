@@ -112,6 +112,43 @@ Public Class DrawTests
     End Sub
 
     <Fact>
+    Public Sub Houdo_WithoutHeight_EndsInErrorNineInsteadOfAnEndlessRadius()
+        Main.Opt_Houdo1.Checked = True
+        Main.Cbo_TPH.Text = ""
+        Read("top.dxf", "low.dxf")
+        Plan_TPcal()
+        Plan_LWcal()
+        get_HANDEL()
+        Dim texts = Answering(Sub() ENTITIES_kigou())
+
+        Assert.Equal(1, Err9)
+        Assert.EndsWith("エラー「9」", texts.Single())
+    End Sub
+
+    ''' <summary>
+    ''' A pitch of 0 never moves the samples along. With the ratio, low.dxf as the first pick
+    ''' starts 500 before top.dxf, so the first probe crosses nothing.
+    ''' </summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub EmptyPitch_EndsInErrorSixInsteadOfSamplingForever(ratio As Boolean)
+        If ratio Then
+            Main.Opt_keikaku.Checked = True
+            Main.Opt_hiritu.Checked = True
+            Main.Cbo_TPB.Text = ""
+            Read("low.dxf", "top.dxf")
+        Else
+            Main.Cbo_pit.Text = ""
+            Read("top.dxf", "low.dxf")
+        End If
+        Dim texts = Answering(Sub() If ratio Then Plan_TPcal2() Else Plan_TPcal())
+
+        Assert.Equal(1, Err6)
+        Assert.EndsWith("エラー「6」", texts.Single())
+    End Sub
+
+    <Fact>
     Public Sub Division_RoundsPitchToLuprecAndCentresMarksInEachPart()
         Main.Opt_bunkatu.Checked = True
         Main.Cbo_bunkatu.Text = "3"

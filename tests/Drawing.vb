@@ -7,6 +7,29 @@ Friend Module Drawing
     Friend ReadOnly DataFolder As String = Path.Combine(Registered.Folder, "data")
 
     Friend Function Draw(firstPick As String, secondPick As String) As OutputDxf
+        Read(firstPick, secondPick)
+        If Main.Opt_keikaku.Checked And Main.Opt_hiritu.Checked Then Plan_TPcal2() Else Plan_TPcal()
+        Assert.Equal(0, Err6)
+        Plan_LWcal()
+        Assert.Equal(0, Err7)
+        get_HANDEL()
+        Assert.Equal(0, Err8)
+        ENTITIES_kigou()
+        Assert.Equal(0, Err9)
+        DXF_Mkei()
+        Assert.Equal(0, Err10)
+        ' PrintLine writes in the system's ANSI code page.
+        Dim dxf As New OutputDxf(File.ReadAllLines(DXFout_name, Text.Encoding.Default))
+        ' No handle twice, and every new one above the input's largest, its $HANDSEED 3A.
+        Assert.Equal(dxf.HandleValues.Count, dxf.HandleValues.Distinct().Count())
+        Assert.All(dxf.Sections("ENTITIES").Skip(1).Where(Function(e) e.Type <> "ENDSEC"), Sub(e) Assert.True(Convert.ToInt32(e.Value(5), 16) > &H3A))
+        Return dxf
+    End Function
+
+    ''' <summary>
+    ''' 作図's steps up to the lengths of both edges, before the marks are placed.
+    ''' </summary>
+    Friend Sub Read(firstPick As String, secondPick As String)
         ' Pline_DXFout's export path; DXF_Mkei writes the result over it.
         DXFout_name = Path.GetDirectoryName(Reflection.Assembly.GetAssembly(GetType(Form_main)).Location) & "\temp.dxf"
         For Each pick In {firstPick, secondPick}
@@ -25,23 +48,7 @@ Friend Module Drawing
         top_length()
         low_length()
         Assert.Equal(0, Err5)
-        If Main.Opt_keikaku.Checked And Main.Opt_hiritu.Checked Then Plan_TPcal2() Else Plan_TPcal()
-        Assert.Equal(0, Err6)
-        Plan_LWcal()
-        Assert.Equal(0, Err7)
-        get_HANDEL()
-        Assert.Equal(0, Err8)
-        ENTITIES_kigou()
-        Assert.Equal(0, Err9)
-        DXF_Mkei()
-        Assert.Equal(0, Err10)
-        ' PrintLine writes in the system's ANSI code page.
-        Dim dxf As New OutputDxf(File.ReadAllLines(DXFout_name, Text.Encoding.Default))
-        ' No handle twice, and every new one above the input's largest, its $HANDSEED 3A.
-        Assert.Equal(dxf.HandleValues.Count, dxf.HandleValues.Distinct().Count())
-        Assert.All(dxf.Sections("ENTITIES").Skip(1).Where(Function(e) e.Type <> "ENDSEC"), Sub(e) Assert.True(Convert.ToInt32(e.Value(5), 16) > &H3A))
-        Return dxf
-    End Function
+    End Sub
 
     ''' <summary>
     ''' The lower edge of low.dxf under top.dxf's straight edge at y = 5000 (x from 0 to 10000):
