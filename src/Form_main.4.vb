@@ -377,6 +377,14 @@ Partial Friend Class Form_main
 			TopMost = True
 			Exit Sub
 		End If
+		If Lst_TPXxi.Count = 0 Then
+			Call VB.Beep()
+			Call MsgBox("図形の作成に失敗しました、作図方法を変えて再度行ってみてください。", MsgBoxStyle.Question, "Auto_法面")
+			GetAuto.SendText = "undo" & vbCr & "e"
+			acad_Tool.send_Com(GetAuto.SendText)
+			TopMost = True
+			Exit Sub
+		End If
 		'ハンドル取得
 		Call main_Drw.get_HANDEL()
 		If Err8 = 1 Then

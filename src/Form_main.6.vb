@@ -31,8 +31,8 @@ Partial Friend Class Form_main
 		If newFname = "False" Then 'キャンセル検査
 			Exit Sub
 		End If
-		' From here on, any write error jumps to PROC_ERR0, which closes the file with no message.
-		' A half-written file can be left behind.
+		' From here on, any write error jumps to PROC_ERR0, which closes the file and then shows the
+		' error message. A half-written file can be left behind.
 		On Error GoTo PROC_ERR0
 		' File number 1 is fixed, so no other file may hold number 1 while this runs. Output mode
 		' empties an existing file, which is why the dialog asks before overwriting.
@@ -135,10 +135,11 @@ Partial Friend Class Form_main
 		PrintLine(1, "A42;" & Cbo_kataW.Text)
 		PrintLine(1, "A43;" & Cbo_siriW.Text)
 ' This label is reached both after the last line is written and after a write error. Either way,
-' file number 1 is closed.
+' file number 1 is closed; after an error the message follows.
 PROC_ERR0: 
 		FileClose(1)
 		newFname = ""
+		If Err.Number <> 0 Then GoTo PROC_ERR
 		Exit Sub
 PROC_ERR: 
 		Beep()

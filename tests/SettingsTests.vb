@@ -76,6 +76,17 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub Save_OnAFullDisk_SaysItFailed()
+        ' The file is a link to /dev/full, where every write fails as on a full disk.
+        Diagnostics.Process.Start("ln", "-s /dev/full """ & DataPath & """").WaitForExit()
+        Dim texts = Answering(Sub() Main.Cmd_Save.PerformClick(), DataPath)
+
+        ' The dialog first asks to overwrite the file that is there.
+        Assert.Equal(2, texts.Count)
+        Assert.EndsWith("エラー「setErr1」", texts(1))
+    End Sub
+
+    <Fact>
     Public Sub CloseBox_AsksFirstAndCancelKeepsTheWindow()
         Dim texts = Answering(Sub() Main.Close(), replies:={DialogResult.Cancel})
         Assert.Equal({"「Auto_法面」を終了します現在の設定は保存されません、よろしいですか？"}, texts)

@@ -38,13 +38,15 @@ Friend Module Ui
                     If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                         texts.Add(CStr(f.GetType().GetField("msgbox_text", Hidden).GetValue(f)))
                         f.DialogResult = If(pending.Count > 0, pending.Dequeue(), DialogResult.OK)
-                    ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible Then
+                    ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso f.Enabled Then
                         Dim dialog As FileDialog = If(Main.CommonDialog1Save.Visible(), Main.CommonDialog1Save, CType(Main.CommonDialog1Open, FileDialog))
                         If fileName Is Nothing Then
                             Field(Of Button)(dialog, "cancelButton").PerformClick()
                         Else
                             Field(Of ComboBox)(dialog, "fileNameComboBox").Text = fileName
-                            Field(Of Button)(dialog, "openSaveButton").PerformClick()
+                            ' Posted, so that this tick ends and a later one answers the box that
+                            ' asks to overwrite; the dialog stays disabled while that box is open.
+                            f.BeginInvoke(New Action(AddressOf Field(Of Button)(dialog, "openSaveButton").PerformClick))
                         End If
                     End If
                 Next
