@@ -12,8 +12,8 @@ Friend Class Class_coord
     Public Function twoline_p(ByVal X1 As Double, ByVal Y1 As Double, ByVal X2 As Double, ByVal Y2 As Double, _
     ByVal X3 As Double, ByVal Y3 As Double, ByVal X4 As Double, ByVal Y4 As Double, ByVal XY As Short) As Double
 
-        Dim c, t As Double
-        Dim t3, t4 As Double
+        Dim c As Double
+        Dim t3 As Double
         Dim Xp, Yp As Double
 
         ' c is the cross product of the two direction vectors. A value near zero means the lines
@@ -26,7 +26,6 @@ Friend Class Class_coord
         ' Example: (0,0)-(2,0) against (1,-1)-(1,1) gives c = -4 and t3 = 0.5, so the crossing is
         ' (1,0).
         t3 = ((Y3 - Y1) * (X4 - X3) - (X3 - X1) * (Y4 - Y3)) / c
-        t4 = ((Y3 - Y1) * (X2 - X1) - (X3 - X1) * (Y2 - Y1)) / c
 
         Xp = X1 + t3 * (X2 - X1)
         Yp = Y1 + t3 * (Y2 - Y1)
@@ -107,14 +106,8 @@ Friend Class Class_coord
     End Function
 
     Public Function line_p(ByVal X0 As Double, ByVal Y0 As Double, ByVal X1 As Double, ByVal Y1 As Double, ByVal L0 As Double, ByVal RT As Short) As Double
-        Dim D(4) As Double
         Dim Dx, Dy, A0 As Double
-        Dim E, N, S As Double
-        D(0) = X0
-        D(1) = Y0
-        D(2) = X1
-        D(3) = Y1
-        D(4) = L0
+        Dim N, S As Double
 
         Dx = X1 - X0
         Dy = Y1 - Y0
@@ -137,7 +130,7 @@ Friend Class Class_coord
         End If
         N = Math.Sqrt(Dx ^ 2 + Dy ^ 2)
         ' A distance longer than the segment is refused.
-        If N < D(4) Then
+        If N < L0 Then
             line_p = 0 : ClasErr1 = "計測エラーが発生"
             Exit Function
         Else
@@ -166,19 +159,10 @@ Friend Class Class_coord
     Public Function arc_p(ByVal X0 As Double, ByVal Y0 As Double, ByVal X1 As Double, ByVal Y1 As Double, ByVal R0 As Double, _
     ByVal F0 As Short, ByVal L0 As Double, ByVal RT As Short) As Double
         Dim S As Double
-        Dim D(6) As Double
         Dim M, Dx, Dy As Double
         Dim A, B, C, R1, N As Double
         Dim Xp, Yp As Double
         Dim S0 As Double
-
-        D(0) = X0
-        D(1) = Y0
-        D(2) = X1
-        D(3) = Y1
-        D(4) = R0
-        D(5) = F0 * -1
-        D(6) = L0
 
         Dx = X1 - X0
         Dy = Y1 - Y0
@@ -223,7 +207,7 @@ Friend Class Class_coord
                     S = Math.Atan(Math.Sqrt(C) / (S * 2)) * 2
                 End If
                 ' L0 may not exceed the arc length R0·angle between the two points.
-                If R0 * Math.Abs(S) < D(6) Then
+                If R0 * Math.Abs(S) < L0 Then
                     arc_p = 0 : ClasErr1 = "計測エラーが発生"
                     Exit Function
                 End If
@@ -247,7 +231,7 @@ Friend Class Class_coord
                 End If
                 ' L0/R0 is the swept angle. Example: R0 10 and L0 5 give 0.5 rad. F0 = 1 lowers
                 ' the polar angle and F0 = -1 raises it. L0 = 0 returns point 0 itself.
-                M = M - D(6) / C * F0
+                M = M - L0 / C * F0
                 A = Xp + C * Math.Cos(M)
                 B = Yp + C * Math.Sin(M)
                 ' The angle is recomputed and wrapped into 0 to 2π for the RT 3 output only. A and
@@ -265,7 +249,7 @@ Friend Class Class_coord
                         M = M + π * 2
                     End If
                 End If
-                M = M - F0 * D(6) / R0
+                M = M - F0 * L0 / R0
                 S0 = M - F0 * π / 2
                 If S0 < 0 Then
                     S0 = S0 + π * 2
@@ -296,9 +280,8 @@ Friend Class Class_coord
     Public Function arc_p2(ByVal X1 As Double, ByVal Y1 As Double, ByVal X2 As Double, ByVal Y2 As Double, ByVal R0 As Double, _
     ByVal F0 As Short, ByVal L0 As Double, ByVal V As Double, ByVal RT As Short) As Double
         Dim Dx, Dy As Double
-        Dim N, L, S As Double
+        Dim L, S As Double
         Dim A0 As Double
-        Dim Vx, Vy As Double
         Dim A1, D1 As Double
         Dim N1 As Double
         Dim A2 As Double
@@ -391,7 +374,6 @@ ExLine:
                 Return Math.Atan(Y / X) * 180 / π
             End If
         ElseIf X < 0 And Y >= 0 Then
-            line_Angl = 90
             Return Math.Atan(Y / X) * 180 / π + 180
         ElseIf X < 0 And Y < 0 Then
             Return Math.Atan(Y / X) * 180 / π + 180
@@ -408,7 +390,6 @@ ExLine:
     Function Arc_dist2(ByVal R As Double, ByVal X1 As Double, ByVal Y1 As Double, ByVal X2 As Double, ByVal Y2 As Double) As Double
         Dim Y, X As Double
         Dim d, A As Double
-        Dim L As Double
 
         X = X2 - X1
         Y = Y2 - Y1
@@ -436,8 +417,8 @@ ExLine:
 
     Function Arc_dist(ByVal R As Double, ByVal X1 As Double, ByVal Y1 As Double, ByVal X2 As Double, ByVal Y2 As Double, ByVal V As Double) As Double
         Dim X, Y As Double
-        Dim L, D, A As Double
-        Dim L0, L1 As Double
+        Dim L, A As Double
+        Dim L0 As Double
         X = X2 - X1
         Y = Y2 - Y1
         L0 = R * 2
@@ -483,12 +464,6 @@ ExLine:
         If L > R * 2 Or R < 0 Then
             Arc_CV_R = 0 : ClasErr1 = "データに誤りがあります"
             Exit Function
-        Else
-            If R = 0 Then
-                R = 0
-            Else
-                R = R
-            End If
         End If
         Return R
     End Function
@@ -536,7 +511,7 @@ ExLine:
 
     End Function
 
-    Public Function ABC_10(ByVal Str_Renamed As String, ByVal n As Short) As Double
+    Public Function ABC_10(ByVal Digits As String, ByVal n As Short) As Double
         Dim KEI, u, K As Integer
         Dim H As String
         Dim s, x As Double
@@ -545,8 +520,8 @@ ExLine:
 
         ' Digits above 9 are letters, A = 10. Each character is taken as a digit without checking
         ' it against n. Example: "1A.8" in base 16 gives 26.5.
-        For KEI = 1 To Len(Str_Renamed)
-            H = UCase(Mid(Str_Renamed, KEI, 1))
+        For KEI = 1 To Len(Digits)
+            H = UCase(Mid(Digits, KEI, 1))
             If H = "." Then
                 u = 1
                 s = 1
