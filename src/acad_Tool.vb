@@ -61,9 +61,9 @@ Module acad_Tool
                 Case Is = "acad"
                     Acad.passHwnd = CInt(myProcess.MainWindowHandle)
                     Acad.procName = "acad"
-                    Acad.ExeVer = CStr(myProcess.MainModule.FileVersionInfo.FileVersion)
+                    Acad.ExeVer = myProcess.MainModule.FileVersionInfo.FileVersion
                     extDwg(myProcess.MainWindowTitle)
-                    Acad.mainTitle = CStr(myProcess.MainWindowTitle)
+                    Acad.mainTitle = myProcess.MainWindowTitle
                     Acad.proId = myProcess.Id
                     ' Val reads only the leading number of characters 2-6. VerNo 16 or above
                     ' selects the newer caption text.
@@ -81,9 +81,9 @@ Module acad_Tool
                 Case Is = "aclt"
                     Acad.passHwnd = CInt(myProcess.MainWindowHandle)
                     Acad.procName = "aclt"
-                    Acad.ExeVer = CStr(myProcess.MainModule.FileVersionInfo.FileVersion)
+                    Acad.ExeVer = myProcess.MainModule.FileVersionInfo.FileVersion
                     extDwg(myProcess.MainWindowTitle)
-                    Acad.mainTitle = CStr(myProcess.MainWindowTitle)
+                    Acad.mainTitle = myProcess.MainWindowTitle
                     Acad.proId = myProcess.Id
                     Acad.VerNo = CSng(Val(Acad.ExeVer.Substring(1, 5)))
                     If Val(Acad.VerNo) >= 16 Then
@@ -97,9 +97,9 @@ Module acad_Tool
                 Case Is = "acadlt"
                     Acad.passHwnd = CInt(myProcess.MainWindowHandle)
                     Acad.procName = "acadlt"
-                    Acad.ExeVer = CStr(myProcess.MainModule.FileVersionInfo.FileVersion)
+                    Acad.ExeVer = myProcess.MainModule.FileVersionInfo.FileVersion
                     extDwg(myProcess.MainWindowTitle)
-                    Acad.mainTitle = CStr(myProcess.MainWindowTitle)
+                    Acad.mainTitle = myProcess.MainWindowTitle
                     Acad.proId = myProcess.Id
                     ' This branch leaves VerNo unchanged and uses the LT caption at every version.
                     GetAuto.TextWindname = GetAuto.TextLTCaption
@@ -146,8 +146,7 @@ Module acad_Tool
         CDS.cbData = UBound(byteData) - LBound(byteData) + 1  ' バイト数
 
         ' メッセージ送信
-        Dim intReturn As Integer
-        intReturn = CInt(SendMessage_7(hWnd, WM_COPYDATA, &H1&, CDS))
+        SendMessage_7(hWnd, WM_COPYDATA, &H1&, CDS)
         ' The buffer stays pinned until SendMessage has returned.
         handle.Free()
         PostMessage(hWnd, WM_NULL, 0, 0)
@@ -157,9 +156,9 @@ Module acad_Tool
         ' Characters 2-5 of the file version pick the path: 17 or above sends UTF-16, below sends
         ' ANSI. com_Acad must have set ExeVer first.
         If Val(Acad.ExeVer.Substring(1, 4)) >= 17 Then
-            Call send_Msg_7(Acad.passHwnd, CStr(strText))
+            Call send_Msg_7(Acad.passHwnd, strText)
         Else
-            Call send_Msg(Acad.passHwnd, CStr(strText))
+            Call send_Msg(Acad.passHwnd, strText)
         End If
     End Sub
 
@@ -187,8 +186,7 @@ Module acad_Tool
         CDS.cbData = UBound(byteData) - LBound(byteData) + 1
 
         ' メッセージ送信
-        Dim intReturn As Integer
-        intReturn = CInt(SendMessage_7(hWnd, WM_COPYDATA, &H1&, CDS))
+        SendMessage_7(hWnd, WM_COPYDATA, &H1&, CDS)
         ' The buffer stays pinned until SendMessage has returned.
         handle.Free()
         PostMessage(hWnd, WM_NULL, 0, 0)

@@ -490,7 +490,7 @@ L0:
             End If
         ElseIf Form_main.Opt_bunkatu.Checked = True Then
             If Form_main.Opt_keikaku.Checked = True Then
-                SKIP = Val(CStr(Ans_TPL)) / Form_main.Cbo_bunkatu.Text
+                SKIP = Ans_TPL / Form_main.Cbo_bunkatu.Text
                 ' Division mode: pitch equals total top length over the number of divisions,
                 ' rounded to the drawing's $LUPREC decimals. Example: length 100 with 8 divisions
                 ' gives 12.5, and samples every 6.25. The rounded pitch is written back to Cbo_TPB
@@ -500,7 +500,7 @@ L0:
                 Form_main.Cbo_TPB.Text = CStr(SKIP)
                 SKIP = SKIP / 2
             Else
-                SKIP = Val(CStr(Ans_TPL)) / Form_main.Cbo_bunkatu.Text
+                SKIP = Ans_TPL / Form_main.Cbo_bunkatu.Text
                 SKIP = System.Math.Round(SKIP, CInt(LUPREC), MidpointRounding.AwayFromZero)
                 Form_main.Cbo_TPB.Text = CStr(SKIP)
                 SKIP = SKIP / 2
