@@ -61,20 +61,20 @@ Partial Friend Class Form_main
 			PrintLine(1, "A10;ObjDraw")
 		End If
 		
-		' CheckState 1 is Checked. An Indeterminate box (2) is saved as 0.
-		If Chk_ObjDEL.CheckState = 1 Then
+		' An Indeterminate box is saved as 0.
+		If Chk_ObjDEL.CheckState = CheckState.Checked Then
 			PrintLine(1, "A11;1")
 		Else
 			PrintLine(1, "A11;0")
 		End If
 		
-		If Chk_tanbu.CheckState = 1 Then
+		If Chk_tanbu.CheckState = CheckState.Checked Then
 			PrintLine(1, "A12;1")
 		Else
 			PrintLine(1, "A12;0")
 		End If
 		
-		If Chk_jiri.CheckState = 1 Then
+		If Chk_jiri.CheckState = CheckState.Checked Then
 			PrintLine(1, "A13;1")
 		Else
 			PrintLine(1, "A13;0")
@@ -86,7 +86,7 @@ Partial Friend Class Form_main
 			PrintLine(1, "A20;bunkatu")
 		End If
 		
-		If Chk_henka.CheckState = 1 Then
+		If Chk_henka.CheckState = CheckState.Checked Then
 			PrintLine(1, "A21;1")
 		Else
 			PrintLine(1, "A21;0")
@@ -97,7 +97,7 @@ Partial Friend Class Form_main
 		PrintLine(1, "A23;" & Cbo_bunkatu.Text)
 		PrintLine(1, "A24;" & Cbo_henka.Text)
 
-		If Chk_henka2.CheckState = 1 Then
+		If Chk_henka2.CheckState = CheckState.Checked Then
 			PrintLine(1, "A25;1")
 		Else
 			PrintLine(1, "A25;0")
@@ -116,18 +116,18 @@ Partial Friend Class Form_main
 		PrintLine(1, "A33;" & Cbo_BWritu.Text)
 		PrintLine(1, "A34;" & Cbo_HWritu.Text)
 		
-		If Chk_tateline.CheckState = 1 Then
+		If Chk_tateline.CheckState = CheckState.Checked Then
 			PrintLine(1, "A35;1")
 		Else
 			PrintLine(1, "A35;0")
 		End If
 		
-		If Chk_kataW.CheckState = 1 Then
+		If Chk_kataW.CheckState = CheckState.Checked Then
 			PrintLine(1, "A40;1")
 		Else
 			PrintLine(1, "A40;0")
 		End If
-		If Chk_siriW.CheckState = 1 Then
+		If Chk_siriW.CheckState = CheckState.Checked Then
 			PrintLine(1, "A41;1")
 		Else
 			PrintLine(1, "A41;0")
@@ -226,35 +226,35 @@ PROC_ERR:
 							Dim Splitter() As String = Split(str, ";", , CompareMethod.Binary)
 							Select Case Splitter(1)
 								Case "1"
-									Chk_ObjDEL.CheckState = 1
+									Chk_ObjDEL.CheckState = CheckState.Checked
 								Case "0"
-									Chk_ObjDEL.CheckState = 0
+									Chk_ObjDEL.CheckState = CheckState.Unchecked
 								' Any value other than "0" or "1" leaves the box checked. Only the
 								' exact text "0" unchecks it.
 								Case Else
-									Chk_ObjDEL.CheckState = 1
+									Chk_ObjDEL.CheckState = CheckState.Checked
 							End Select
 						End If
 						If Microsoft.VisualBasic.Left(str, 4) = "A12;" Then
 							Dim Splitter() As String = Split(str, ";", , CompareMethod.Binary)
 							Select Case Splitter(1)
 								Case "1"
-									Chk_tanbu.CheckState = 1
+									Chk_tanbu.CheckState = CheckState.Checked
 								Case "0"
-									Chk_tanbu.CheckState = 0
+									Chk_tanbu.CheckState = CheckState.Unchecked
 								Case Else
-									Chk_tanbu.CheckState = 1
+									Chk_tanbu.CheckState = CheckState.Checked
 							End Select
 						End If
 						If Microsoft.VisualBasic.Left(str, 4) = "A13;" Then
 							Dim Splitter() As String = Split(str, ";", , CompareMethod.Binary)
 							Select Case Splitter(1)
 								Case "1"
-									Chk_jiri.CheckState = 1
+									Chk_jiri.CheckState = CheckState.Checked
 								Case "0"
-									Chk_jiri.CheckState = 0
+									Chk_jiri.CheckState = CheckState.Unchecked
 								Case Else
-									Chk_jiri.CheckState = 1
+									Chk_jiri.CheckState = CheckState.Checked
 							End Select
 						End If
 						If Microsoft.VisualBasic.Left(str, 4) = "A20;" Then
@@ -272,11 +272,11 @@ PROC_ERR:
 							Dim Splitter() As String = Split(str, ";", , CompareMethod.Binary)
 							Select Case Splitter(1)
 								Case "1"
-									Chk_henka.CheckState = 1
+									Chk_henka.CheckState = CheckState.Checked
 								Case "0"
-									Chk_henka.CheckState = 0
+									Chk_henka.CheckState = CheckState.Unchecked
 								Case Else
-									Chk_henka.CheckState = 1
+									Chk_henka.CheckState = CheckState.Checked
 							End Select
 						End If
 						If Microsoft.VisualBasic.Left(str, 4) = "A22;" Then
@@ -296,11 +296,11 @@ PROC_ERR:
 							Dim Splitter() As String = Split(str, ";", , CompareMethod.Binary)
 							Select Case Splitter(1)
 								Case "1"
-									Chk_henka2.CheckState = 1
+									Chk_henka2.CheckState = CheckState.Checked
 								Case "0"
-									Chk_henka2.CheckState = 0
+									Chk_henka2.CheckState = CheckState.Unchecked
 								Case Else
-									Chk_henka2.CheckState = 1
+									Chk_henka2.CheckState = CheckState.Checked
 							End Select
 						End If
 						If Microsoft.VisualBasic.Left(str, 4) = "A26;" Then
@@ -340,33 +340,33 @@ PROC_ERR:
 							Dim Splitter() As String = Split(str, ";", , CompareMethod.Binary)
 							Select Case Splitter(1)
 								Case "1"
-									Chk_tateline.CheckState = 1
+									Chk_tateline.CheckState = CheckState.Checked
 								Case "0"
-									Chk_tateline.CheckState = 0
+									Chk_tateline.CheckState = CheckState.Unchecked
 								Case Else
-									Chk_tateline.CheckState = 1
+									Chk_tateline.CheckState = CheckState.Checked
 							End Select
 						End If
 						If Microsoft.VisualBasic.Left(str, 4) = "A40;" Then
 							Dim Splitter() As String = Split(str, ";", , CompareMethod.Binary)
 							Select Case Splitter(1)
 								Case "1"
-									Chk_kataW.CheckState = 1
+									Chk_kataW.CheckState = CheckState.Checked
 								Case "0"
-									Chk_kataW.CheckState = 0
+									Chk_kataW.CheckState = CheckState.Unchecked
 								Case Else
-									Chk_kataW.CheckState = 1
+									Chk_kataW.CheckState = CheckState.Checked
 							End Select
 						End If
 						If Microsoft.VisualBasic.Left(str, 4) = "A41;" Then
 							Dim Splitter() As String = Split(str, ";", , CompareMethod.Binary)
 							Select Case Splitter(1)
 								Case "1"
-									Chk_siriW.CheckState = 1
+									Chk_siriW.CheckState = CheckState.Checked
 								Case "0"
-									Chk_siriW.CheckState = 0
+									Chk_siriW.CheckState = CheckState.Unchecked
 								Case Else
-									Chk_siriW.CheckState = 1
+									Chk_siriW.CheckState = CheckState.Checked
 							End Select
 						End If
 						If Microsoft.VisualBasic.Left(str, 4) = "A42;" Then

@@ -4,9 +4,6 @@ Imports VB = Microsoft.VisualBasic
 Partial Friend Class Form_main
 	Inherits System.Windows.Forms.Form
 
-#Region "Windows フォーム デザイナで生成されたコード "
-#End Region
-
 	Private Sub Lbl_URL_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Lbl_URL.Click
 		System.Diagnostics.Process.Start("http://www.slope-tools.example/")
 		' Magenta marks the link as already opened.
@@ -41,7 +38,7 @@ Partial Friend Class Form_main
 		End If
 		' Unchecked means the first pick is the top edge and the second is the lower edge; checked
 		' reverses the order.
-		If Chk_jiri.CheckState = 0 Then
+		If Chk_jiri.CheckState = CheckState.Unchecked Then
 			Call main_Drw.top_Listup()
 		Else
 			Call main_Drw.low_Listup()
@@ -77,7 +74,7 @@ Partial Friend Class Form_main
 		End If
 
 		' The second pick fills whichever edge the first pick did not.
-		If Chk_jiri.CheckState = 0 Then
+		If Chk_jiri.CheckState = CheckState.Unchecked Then
 			Call main_Drw.low_Listup()
 
 		Else
@@ -261,7 +258,7 @@ Partial Friend Class Form_main
 			TopMost = True
 			Exit Sub
 		End If
-		If Chk_jiri.CheckState = 0 Then
+		If Chk_jiri.CheckState = CheckState.Unchecked Then
 			Call main_Drw.top_Listup()
 		Else
 			Call main_Drw.low_Listup()
@@ -293,7 +290,7 @@ Partial Friend Class Form_main
 			Exit Sub
 		End If
 
-		If Chk_jiri.CheckState = 0 Then
+		If Chk_jiri.CheckState = CheckState.Unchecked Then
 			Call main_Drw.low_Listup()
 
 		Else
@@ -471,7 +468,7 @@ Partial Friend Class Form_main
 			For i = 7 To 20
 				.Items.Add(CStr(500 * i))
 			Next
-			.Text = CStr(2000)
+			.Text = "2000"
 
 		End With
 
@@ -489,7 +486,7 @@ Partial Friend Class Form_main
 			For i = 2 To 10
 				.Items.Add(CStr(100 * i))
 			Next
-			.Text = CStr(50)
+			.Text = "50"
 
 		End With
 
@@ -509,7 +506,7 @@ Partial Friend Class Form_main
 			For i2 = 2 To 20
 				.Items.Add(CStr(1000 * i2))
 			Next
-			.Text = CStr(8000)
+			.Text = "8000"
 
 		End With
 
@@ -527,7 +524,7 @@ Partial Friend Class Form_main
 			For i = 2 To 20
 				.Items.Add(CStr(100 * i))
 			Next
-			.Text = CStr(300)
+			.Text = "300"
 
 		End With
 		Chk_henka2.CheckState = System.Windows.Forms.CheckState.Checked
@@ -551,7 +548,7 @@ Partial Friend Class Form_main
 			For i = 7 To 20
 				.Items.Add(CStr(500 * i))
 			Next
-			.Text = CStr(1000)
+			.Text = "1000"
 
 		End With
 
@@ -573,7 +570,7 @@ Partial Friend Class Form_main
 			For i = 3 To 20
 				.Items.Add(CStr(500 * i))
 			Next
-			.Text = CStr(500)
+			.Text = "500"
 
 		End With
 
@@ -620,7 +617,7 @@ Partial Friend Class Form_main
 			For i = 3 To 20
 				.Items.Add(CStr(50 * i))
 			Next
-			.Text = CStr(100)
+			.Text = "100"
 		End With
 		With Cbo_siriW
 
@@ -635,7 +632,7 @@ Partial Friend Class Form_main
 			For i = 3 To 20
 				.Items.Add(CStr(50 * i))
 			Next
-			.Text = CStr(100)
+			.Text = "100"
 		End With
 
 	End Sub

@@ -589,8 +589,6 @@ Partial Friend Class Form_main
 	End Sub
 
 	Private Sub Cbo_HWritu_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Cbo_HWritu.KeyUp
-		Dim KeyCode As Short = eventArgs.KeyCode
-		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		' AndAlso keeps CDbl away from non-numeric or empty text. Values above 1 or below 0 only
 		' raise a warning, and the text is left as entered. The KeyUp and Leave handlers must use
 		' the same bounds.
@@ -608,8 +606,6 @@ Partial Friend Class Form_main
 	End Sub
 
 	Private Sub Cbo_BWritu_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Cbo_BWritu.KeyUp
-		Dim KeyCode As Short = eventArgs.KeyCode
-		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		' The allowed range here is 0 to 2, matching the Leave handler below.
 		If IsNumeric(Cbo_BWritu.Text) AndAlso (CDbl(Cbo_BWritu.Text) > 2 Or CDbl(Cbo_BWritu.Text) < 0) Then
 			Beep()
@@ -825,10 +821,10 @@ Partial Friend Class Form_main
 
 	Private Sub Cmd_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cmd_Cancel.Click
 		Beep()
-		' MsgBox returns 1 for OK. The settings are written before exiting because
+		' The settings are written before exiting because
 		' Application.Exit closes the form with CloseReason.ApplicationExitCall. That close skips
 		' the "not saved" prompt in FormClosing.
-		If MsgBox("「Auto_法面」を終了します、よろしいですか？", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Auto_法面") = 1 Then
+		If MsgBox("「Auto_法面」を終了します、よろしいですか？", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Auto_法面") = MsgBoxResult.Ok Then
 			Call out_ini()
 			System.Windows.Forms.Application.Exit()
 		End If
@@ -837,8 +833,8 @@ Partial Friend Class Form_main
 
 	Private Sub Cmd_syoki_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Cmd_syoki.Click
 		Beep()
-		' MsgBox returns 1 for OK. set_kihon runs only after that confirmation.
-		If MsgBox("初期設定に戻します、よろしいですか？", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Auto_法面") = 1 Then
+		' set_kihon runs only after that confirmation.
+		If MsgBox("初期設定に戻します、よろしいですか？", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Auto_法面") = MsgBoxResult.Ok Then
 			Call set_kihon()
 		End If
 		
@@ -846,13 +842,12 @@ Partial Friend Class Form_main
 
 	Private Sub Form_main_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 		Dim Cancel As Boolean = eventArgs.Cancel
-        Dim UnloadMode As System.Windows.Forms.CloseReason = eventArgs.CloseReason
 
 		' Only a user close, such as the title-bar button or Alt+F4, asks for confirmation. Closes
 		' started by Application.Exit or Windows pass through without a prompt.
 		If eventArgs.CloseReason = System.Windows.Forms.CloseReason.UserClosing Then
 			Beep()
-			If MsgBox("「Auto_法面」を終了します現在の設定は保存されません、よろしいですか？", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Auto_法面") = 1 Then
+			If MsgBox("「Auto_法面」を終了します現在の設定は保存されません、よろしいですか？", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Auto_法面") = MsgBoxResult.Ok Then
 				
 			Else
 				Cancel = True

@@ -74,20 +74,20 @@ Partial Friend Class Form_main
             PrintLine(1, "A10;ObjDraw")
         End If
 
-        ' CheckState 1 is Checked. Indeterminate is stored as 0, the same as Unchecked.
-        If Chk_ObjDEL.CheckState = 1 Then
+        ' Indeterminate is stored as 0, the same as Unchecked.
+        If Chk_ObjDEL.CheckState = CheckState.Checked Then
             PrintLine(1, "A11;1")
         Else
             PrintLine(1, "A11;0")
         End If
 
-        If Chk_tanbu.CheckState = 1 Then
+        If Chk_tanbu.CheckState = CheckState.Checked Then
             PrintLine(1, "A12;1")
         Else
             PrintLine(1, "A12;0")
         End If
 
-        If Chk_jiri.CheckState = 1 Then
+        If Chk_jiri.CheckState = CheckState.Checked Then
             PrintLine(1, "A13;1")
         Else
             PrintLine(1, "A13;0")
@@ -101,7 +101,7 @@ Partial Friend Class Form_main
             PrintLine(1, "A20;bunkatu")
         End If
 
-        If Chk_henka.CheckState = 1 Then
+        If Chk_henka.CheckState = CheckState.Checked Then
             PrintLine(1, "A21;1")
         Else
             PrintLine(1, "A21;0")
@@ -113,7 +113,7 @@ Partial Friend Class Form_main
         PrintLine(1, "A23;" & Cbo_bunkatu.Text)    'PIT数(Soil)
         PrintLine(1, "A24;" & Cbo_henka.Text)    'PIT数(変化)
 
-        If Chk_henka2.CheckState = 1 Then
+        If Chk_henka2.CheckState = CheckState.Checked Then
             PrintLine(1, "A25;1")
         Else
             PrintLine(1, "A25;0")
@@ -135,20 +135,20 @@ Partial Friend Class Form_main
         PrintLine(1, "A33;" & Cbo_BWritu.Text)    '断面高(Write)
         PrintLine(1, "A34;" & Cbo_HWritu.Text)    '断面高(Height)
 
-        If Chk_tateline.CheckState = 1 Then
+        If Chk_tateline.CheckState = CheckState.Checked Then
             PrintLine(1, "A35;1")
         Else
             PrintLine(1, "A35;0")
         End If
         '=========================================================================================
         '=========================================================================================
-        If Chk_kataW.CheckState = 1 Then
+        If Chk_kataW.CheckState = CheckState.Checked Then
             PrintLine(1, "A40;1")
         Else
             PrintLine(1, "A40;0")
         End If
 
-        If Chk_siriW.CheckState = 1 Then
+        If Chk_siriW.CheckState = CheckState.Checked Then
             PrintLine(1, "A41;1")
         Else
             PrintLine(1, "A41;0")
